@@ -16,15 +16,20 @@ Public Class LanczosTests
         End Using
     End Sub
 
-    Private Shared Function SizeFor(mode As Integer, srcWidth As Integer, srcHeight As Integer) As Size
+    ' Sets Setting the way MainForm.init does with the form's default values.
+    Private Shared Sub UseMode(mode As Integer)
         Dim s As Setting = Setting.GetInstance
         s.mode = mode
         s.ExtraValue1 = 320
         s.ExtraValue2 = 240
         s.ExtraValue3 = 250
         s.ExtraValue4 = 0.5
+    End Sub
+
+    Private Shared Function SizeFor(mode As Integer, srcWidth As Integer, srcHeight As Integer) As Size
+        UseMode(mode)
         setWH(srcWidth, srcHeight)
-        Return New Size(s.dstWidth, s.dstHeight)
+        Return New Size(Setting.GetInstance.dstWidth, Setting.GetInstance.dstHeight)
     End Function
 
     <Fact>
@@ -59,7 +64,7 @@ Public Class LanczosTests
             flat.Save(source, format)
         End Using
         Using form As New MainForm()
-            SizeFor(3, 60, 40)
+            UseMode(3)
             SourceBitmap = New Bitmap(source)
             setWH(SourceBitmap.Width, SourceBitmap.Height)
             doFilter(form, source, extension)

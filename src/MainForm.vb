@@ -42,6 +42,10 @@ Public Class MainForm
                     doFilter(Me, filename, extensionName)
                     SourceBitmap.Dispose()
                 Catch ex As Exception
+                    ' A failure part way leaves the bitmaps open, so they are released here.
+                    If SourceBitmap IsNot Nothing Then SourceBitmap.Dispose()
+                    If HorizontalPassBitmap IsNot Nothing Then HorizontalPassBitmap.Dispose()
+                    If ResultBitmap IsNot Nothing Then ResultBitmap.Dispose()
                 End Try
                 prgbar = prgbar + 1
                 PBar.Value = prgbar
@@ -53,12 +57,10 @@ Public Class MainForm
         End If
     End Sub
     Private Sub btn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StartButton.Click
-        ' A failed parse in init only shows a message, and JIKKOU still runs with whatever Setting
-        ' already held.
-        init()
-        JIKKOU()
+        ' A failed parse in init shows a message, and JIKKOU does not run.
+        If init() Then JIKKOU()
     End Sub
-    Private Sub init()
+    Private Function init() As Boolean
         Dim setg As Setting = Setting.GetInstance
         Try
             ' Int truncates, so "320.9" gives 320. Text that is not a number throws and leaves the
@@ -77,9 +79,10 @@ Public Class MainForm
             End If
         Catch ex As Exception
             MsgBox("指定を見直してください。")
+            Return False
         End Try
-
-    End Sub
+        Return True
+    End Function
 
     Private Sub MainForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         WidthTextBox.Text = 320

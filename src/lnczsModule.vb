@@ -285,10 +285,11 @@ Module lnczsModule
             frm1.PBar2.Value = prgbar2
         Next
         Dim myImageCodecInfo As System.Drawing.Imaging.ImageCodecInfo = Nothing
-        ' The extension match ignores case. Only ".jpg" and ".png" get the "+" name. Any other
-        ' extension, ".jpeg" included, is saved as PNG with ".png" in its place.
+        ' The extension match ignores case. ".jpg" and ".png" get "+" in place of the extension's
+        ' dot. Any other file, ".jpeg" included, is saved as PNG under its whole name and "+.png",
+        ' so a PNG of the same base name is not written over.
         If StrConv(fexNm, VbStrConv.Lowercase) = ".jpg" Then
-            imgNm = Replace(fNm, fexNm, "+.jpg", 1, -1, CompareMethod.Text)
+            imgNm = Mid(fNm, 1, Len(fNm) - Len(fexNm)) & "+.jpg"
             Dim myEncoderParameters As New System.Drawing.Imaging.EncoderParameters(1)
             Dim myEncoderParameter As New _
             System.Drawing.Imaging.EncoderParameter( _
@@ -308,10 +309,10 @@ Module lnczsModule
             End If
             ResultBitmap.Save(imgNm, myImageCodecInfo, myEncoderParameters)
         ElseIf StrConv(fexNm, VbStrConv.Lowercase) = ".png" Then
-            imgNm = Replace(fNm, fexNm, "+.png", 1, -1, CompareMethod.Text)
+            imgNm = Mid(fNm, 1, Len(fNm) - Len(fexNm)) & "+.png"
             ResultBitmap.Save(imgNm, System.Drawing.Imaging.ImageFormat.Png)
         Else
-            imgNm = Replace(fNm, fexNm, ".png", 1, -1, CompareMethod.Text)
+            imgNm = fNm & "+.png"
             ResultBitmap.Save(imgNm, System.Drawing.Imaging.ImageFormat.Png)
         End If
         ResultBitmap.Dispose()

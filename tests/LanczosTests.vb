@@ -50,7 +50,7 @@ Public Class LanczosTests
     <Theory>
     <InlineData(".png", "+.png")>
     <InlineData(".jpg", "+.jpg")>
-    <InlineData(".bmp", ".png")>
+    <InlineData(".bmp", ".bmp+.png")>
     Public Sub ResizingAFileWritesItsOutputBesideIt(extension As String, outputEnding As String)
         Dim folder As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
         Directory.CreateDirectory(folder)
@@ -62,6 +62,8 @@ Public Class LanczosTests
                 g.Clear(Color.FromArgb(200, 100, 50))
             End Using
             flat.Save(source, format)
+            ' A PNG of the same base name, as folder mode may find beside a BMP; it must stay as it is.
+            flat.Save(Path.Combine(folder, "photo.png"), Imaging.ImageFormat.Png)
         End Using
         Using form As New MainForm()
             UseMode(3)
@@ -76,6 +78,9 @@ Public Class LanczosTests
             Assert.InRange(CInt(middle.R), 196, 204)
             Assert.InRange(CInt(middle.G), 96, 104)
             Assert.InRange(CInt(middle.B), 46, 54)
+        End Using
+        Using original As New Bitmap(Path.Combine(folder, "photo.png"))
+            Assert.Equal(New Size(60, 40), original.Size)
         End Using
         Directory.Delete(folder, True)
     End Sub

@@ -65,10 +65,10 @@ Public Class MainForm
         Try
             ' Int truncates, so "320.9" gives 320. Text that is not a number throws and leaves the
             ' earlier value in place.
-            setg.ExtraValue1 = CType(Int(WidthTextBox.Text), Integer)
-            setg.ExtraValue2 = CType(Int(HeightTextBox.Text), Integer)
-            setg.ExtraValue3 = CType(Int(LongSideTextBox.Text), Integer)
-            setg.ExtraValue4 = CType(ScaleTextBox.Text, Double)
+            setg.specWidth = CType(Int(WidthTextBox.Text), Integer)
+            setg.specHeight = CType(Int(HeightTextBox.Text), Integer)
+            setg.specLongSide = CType(Int(LongSideTextBox.Text), Integer)
+            setg.specScale = CType(ScaleTextBox.Text, Double)
             ' These mode numbers are the cases handled in setWH.
             If SizeModeRadio.Checked = True Then
                 setg.mode = 1

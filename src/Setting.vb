@@ -4,10 +4,10 @@ Public Class Setting
     Public dstWidth As Integer = 0
     Public dstHeight As Integer = 0
     Public mode As Integer
-    Public ExtraValue1 As Integer
-    Public ExtraValue2 As Integer
-    Public ExtraValue3 As Integer
-    Public ExtraValue4 As Double
+    Public specWidth As Integer
+    Public specHeight As Integer
+    Public specLongSide As Integer
+    Public specScale As Double
 
     ''' <summary>
     ''' Built once on first use of the class; GetInstance always returns this same object, so a
@@ -31,11 +31,11 @@ Public Class Setting
         msg &= "dstWidth: " & dstWidth & vbCrLf
         msg &= "dstHeight: " & dstHeight & vbCrLf
         msg &= "mode: " & mode & vbCrLf
-        ' The extra values appear as tb1 to tb4 in the message.
-        msg &= "tb1: " & ExtraValue1 & vbCrLf
-        msg &= "tb2: " & ExtraValue2 & vbCrLf
-        msg &= "tb3: " & ExtraValue3 & vbCrLf
-        msg &= "tb4: " & ExtraValue4 & vbCrLf
+        ' The specified values appear as tb1 to tb4 in the message.
+        msg &= "tb1: " & specWidth & vbCrLf
+        msg &= "tb2: " & specHeight & vbCrLf
+        msg &= "tb3: " & specLongSide & vbCrLf
+        msg &= "tb4: " & specScale & vbCrLf
         MsgBox(msg)
     End Sub
 End Class

@@ -35,28 +35,28 @@ Module lnczsModule
         Dim tmp As Double
         Select Case s.mode
             Case 1                          '指定の幅，高さ
-                s.dstWidth = s.ExtraValue1
-                s.dstHeight = s.ExtraValue2
+                s.dstWidth = s.specWidth
+                s.dstHeight = s.specHeight
             Case 2                          '指定された大きさのどちらかに収まる
-                ' The long side gets ExtraValue3 and the short side is scaled and truncated:
+                ' The long side gets specLongSide and the short side is scaled and truncated:
                 ' 4000x3000 with 250 gives 250x187.
                 If s.srcWidth >= s.srcHeight Then
-                    s.dstWidth = s.ExtraValue3
-                    tmp = s.ExtraValue3 / s.srcWidth
+                    s.dstWidth = s.specLongSide
+                    tmp = s.specLongSide / s.srcWidth
                     s.dstHeight = CType(Int(tmp * s.srcHeight), Integer)
                 Else
-                    s.dstHeight = s.ExtraValue3
-                    tmp = s.ExtraValue3 / s.srcHeight
+                    s.dstHeight = s.specLongSide
+                    tmp = s.specLongSide / s.srcHeight
                     s.dstWidth = CType(Int(tmp * s.srcWidth), Integer)
                 End If
             Case 3                          '倍率指定
                 ' Int truncates, so 0.5 of 1001 gives 500. A small enough factor gives 0, and New
                 ' Bitmap throws for that.
-                s.dstWidth = CType(Int(s.srcWidth * s.ExtraValue4), Integer)
-                s.dstHeight = CType(Int(s.srcHeight * s.ExtraValue4), Integer)
+                s.dstWidth = CType(Int(s.srcWidth * s.specScale), Integer)
+                s.dstHeight = CType(Int(s.srcHeight * s.specScale), Integer)
             Case Else
-                s.dstWidth = s.ExtraValue1      'バカ対策
-                s.dstHeight = s.ExtraValue2     'バカ対策
+                s.dstWidth = s.specWidth      'バカ対策
+                s.dstHeight = s.specHeight     'バカ対策
         End Select
         ' Upscaling never happens: if either side would grow, both sides fall back to the source
         ' size.

@@ -20,10 +20,10 @@ Public Class LanczosTests
     Private Shared Sub UseMode(mode As Integer)
         Dim s As Setting = Setting.GetInstance
         s.mode = mode
-        s.ExtraValue1 = 320
-        s.ExtraValue2 = 240
-        s.ExtraValue3 = 250
-        s.ExtraValue4 = 0.5
+        s.specWidth = 320
+        s.specHeight = 240
+        s.specLongSide = 250
+        s.specScale = 0.5
     End Sub
 
     Private Shared Function SizeFor(mode As Integer, srcWidth As Integer, srcHeight As Integer) As Size

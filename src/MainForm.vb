@@ -56,7 +56,7 @@ Public Class MainForm
 
         End If
     End Sub
-    Private Sub btn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StartButton.Click
+    Private Sub StartButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StartButton.Click
         ' A failed parse in init shows a message, and JIKKOU does not run.
         If init() Then JIKKOU()
     End Sub
